@@ -701,14 +701,14 @@ namespace QuasaZa
             // again while connected does nothing.
             if (!connected)
             {
-                String sAdrMPI = MPIAdr.Text.ToString();
-                Int32 iAdrMPI =  System.Convert.ToInt32(sAdrMPI, 10);
-
-                Int32 iRack   =  System.Convert.ToInt32(tbRack.Text.ToString());
-                Int32 iSlot   =  System.Convert.ToInt32(tbSlot.Text.ToString());
-
                 try
                 {
+                    String sAdrMPI = MPIAdr.Text.ToString();
+                    Int32 iAdrMPI =  System.Convert.ToInt32(sAdrMPI, 10);
+
+                    Int32 iRack   =  System.Convert.ToInt32(tbRack.Text.ToString());
+                    Int32 iSlot   =  System.Convert.ToInt32(tbSlot.Text.ToString());
+
                     SPS_3.Connect_DP(PLCNames.Text.ToString(), iAdrMPI, iRack, iSlot);
                     connected = true;
                     checkConnect.Checked = true;
@@ -754,21 +754,27 @@ namespace QuasaZa
 
         private void StartBulk_Click(object sender, System.EventArgs e)
         {
-
-            String sClock = BulkClk.Text.ToString();
-            Int32 iClock = System.Convert.ToInt32(sClock, 10);
-            // The interval is clamped to 10..10000 ms: 5 becomes 10 and 20000 becomes 10000.
-            if (iClock < 10)
+            try
             {
-                iClock = 10;
+                String sClock = BulkClk.Text.ToString();
+                Int32 iClock = System.Convert.ToInt32(sClock, 10);
+                // The interval is clamped to 10..10000 ms: 5 becomes 10 and 20000 becomes 10000.
+                if (iClock < 10)
+                {
+                    iClock = 10;
+                }
+                if (iClock > 10000)
+                {
+                    iClock = 10000;
+                }
+                timer1.Interval = iClock;
+                timer1.Enabled = true;
             }
-            if (iClock > 10000)
+            catch
             {
-                iClock = 10000;
+                string sError = "Error";
+                MessageBox.Show(sError);
             }
-            timer1.Interval = iClock;
-            timer1.Enabled = true;
-
         } // StartBulk_Click
 
 

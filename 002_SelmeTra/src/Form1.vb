@@ -73,11 +73,11 @@ Public Class Form1
         Dim slot As Integer
         Dim myString As String
 
-        myString = MPIAdr.Text.ToString()
-        DPAdr = Convert.ToInt32(myString, 10)
-        rack = Convert.ToInt32(tbRack.Text)
-        slot = Convert.ToInt32(tbSlot.Text)
         Try
+            myString = MPIAdr.Text.ToString()
+            DPAdr = Convert.ToInt32(myString, 10)
+            rack = Convert.ToInt32(tbRack.Text)
+            slot = Convert.ToInt32(tbSlot.Text)
             SPS_3.Connect_DP(PLCNames.Text.ToString(), DPAdr, rack, slot)
             connected = True
             ' CheckConnect is disabled in the designer, so only this code sets it; it mirrors
@@ -324,21 +324,27 @@ Public Class Form1
     '                           Zyklisches Lesen starten
     '----------------------------------------------------------------------------------------------
     Private Sub StartBulk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles StartBulk.Click
+        Dim hresult As String
         Dim myString As String
         Dim intervall As Integer
 
-        myString = BulkClk.Text.ToString()
-        intervall = Convert.ToInt32(myString, 10)
-        ' Clamped to 10..10000 ms: 5 becomes 10, 20000 becomes 10000. The timer starts even
-        ' without a connection; ticks then only clear the list.
-        If intervall < 10 Then
-            intervall = 10
-        End If
-        If intervall > 10000 Then
-            intervall = 10000
-        End If
-        timer1.Interval = intervall
-        timer1.Enabled = True
+        Try
+            myString = BulkClk.Text.ToString()
+            intervall = Convert.ToInt32(myString, 10)
+            ' Clamped to 10..10000 ms: 5 becomes 10, 20000 becomes 10000. The timer starts even
+            ' without a connection; ticks then only clear the list.
+            If intervall < 10 Then
+                intervall = 10
+            End If
+            If intervall > 10000 Then
+                intervall = 10000
+            End If
+            timer1.Interval = intervall
+            timer1.Enabled = True
+        Catch
+            hresult = "Error"
+            MessageBox.Show(hresult)
+        End Try
     End Sub
 
 

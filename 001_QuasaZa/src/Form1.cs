@@ -703,13 +703,13 @@ namespace QuasaZa
             {
                 try
                 {
-                    String sAdrMPI = MPIAdr.Text.ToString();
+                    String sAdrMPI = MPIAdr.Text;
                     Int32 iAdrMPI =  System.Convert.ToInt32(sAdrMPI, 10);
 
-                    Int32 iRack   =  System.Convert.ToInt32(tbRack.Text.ToString());
-                    Int32 iSlot   =  System.Convert.ToInt32(tbSlot.Text.ToString());
+                    Int32 iRack   =  System.Convert.ToInt32(tbRack.Text);
+                    Int32 iSlot   =  System.Convert.ToInt32(tbSlot.Text);
 
-                    SPS_3.Connect_DP(PLCNames.Text.ToString(), iAdrMPI, iRack, iSlot);
+                    SPS_3.Connect_DP(PLCNames.Text, iAdrMPI, iRack, iSlot);
                     connected = true;
                     checkConnect.Checked = true;
                 }
@@ -756,7 +756,7 @@ namespace QuasaZa
         {
             try
             {
-                String sClock = BulkClk.Text.ToString();
+                String sClock = BulkClk.Text;
                 Int32 iClock = System.Convert.ToInt32(sClock, 10);
                 // The interval is clamped to 10..10000 ms: 5 becomes 10 and 20000 becomes 10000.
                 if (iClock < 10)
@@ -933,7 +933,7 @@ namespace QuasaZa
             {
                 try
                 {
-                    SPS.set_MD(10, System.Convert.ToInt32(MD10_Box.Text.ToString()));
+                    SPS.set_MD(10, System.Convert.ToInt32(MD10_Box.Text));
                 }
                 catch
                 {
@@ -1092,7 +1092,7 @@ namespace QuasaZa
             {
                 try
                 {
-                    SPS.set_MW(20, System.Convert.ToInt32(MW_20Box.Text.ToString()));
+                    SPS.set_MW(20, System.Convert.ToInt32(MW_20Box.Text));
                 }
                 catch
                 {
@@ -1125,7 +1125,7 @@ namespace QuasaZa
             {
                 try
                 {
-                    SPS.set_DW(20, 4, System.Convert.ToInt32(DB20_Box.Text.ToString()));
+                    SPS.set_DW(20, 4, System.Convert.ToInt32(DB20_Box.Text));
                 }
                 catch
                 {

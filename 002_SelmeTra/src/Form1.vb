@@ -74,11 +74,11 @@ Public Class Form1
         Dim myString As String
 
         Try
-            myString = MPIAdr.Text.ToString()
+            myString = MPIAdr.Text
             DPAdr = Convert.ToInt32(myString, 10)
             rack = Convert.ToInt32(tbRack.Text)
             slot = Convert.ToInt32(tbSlot.Text)
-            SPS_3.Connect_DP(PLCNames.Text.ToString(), DPAdr, rack, slot)
+            SPS_3.Connect_DP(PLCNames.Text, DPAdr, rack, slot)
             connected = True
             ' CheckConnect is disabled in the designer, so only this code sets it; it mirrors
             ' connected.
@@ -234,7 +234,7 @@ Public Class Form1
         Try
             ' Convert.ToInt16 accepts -32768..32767. Larger text raises OverflowException, which
             ' shows the error box and writes nothing.
-            SPS.MW(20) = Convert.ToInt16(MW_20Box.Text.ToString())
+            SPS.MW(20) = Convert.ToInt16(MW_20Box.Text)
         Catch
             hresult = "Error"
             MessageBox.Show(hresult)
@@ -274,7 +274,7 @@ Public Class Form1
         End If
 
         Try
-            SPS.MD(10) = Convert.ToInt32(MD10_Box.Text.ToString())
+            SPS.MD(10) = Convert.ToInt32(MD10_Box.Text)
         Catch
             hresult = "Error"
             MessageBox.Show(hresult)
@@ -312,7 +312,7 @@ Public Class Form1
         End If
 
         Try
-            SPS.DW(20, 4) = Convert.ToInt32(DB20_Box.Text.ToString())
+            SPS.DW(20, 4) = Convert.ToInt32(DB20_Box.Text)
         Catch
             hresult = "Error"
             MessageBox.Show(hresult)
@@ -329,7 +329,7 @@ Public Class Form1
         Dim intervall As Integer
 
         Try
-            myString = BulkClk.Text.ToString()
+            myString = BulkClk.Text
             intervall = Convert.ToInt32(myString, 10)
             ' Clamped to 10..10000 ms: 5 becomes 10, 20000 becomes 10000. The timer starts even
             ' without a connection; ticks then only clear the list.

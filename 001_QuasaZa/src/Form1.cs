@@ -703,8 +703,7 @@ namespace QuasaZa
             {
                 try
                 {
-                    String sAdrMPI = MPIAdr.Text;
-                    Int32 iAdrMPI =  System.Convert.ToInt32(sAdrMPI, 10);
+                    Int32 iAdrMPI =  System.Convert.ToInt32(MPIAdr.Text, 10);
 
                     Int32 iRack   =  System.Convert.ToInt32(tbRack.Text);
                     Int32 iSlot   =  System.Convert.ToInt32(tbSlot.Text);
@@ -720,8 +719,7 @@ namespace QuasaZa
                     connected = false;
 
                     checkConnect.Checked = false;
-                    string sError = "Error";
-                    MessageBox.Show(sError);
+                    MessageBox.Show("Error");
                 }
             }
         } // Connect_Click
@@ -746,8 +744,7 @@ namespace QuasaZa
                 }
                 catch
                 {
-                    string sError = "Error";
-                    MessageBox.Show(sError);
+                    MessageBox.Show("Error");
                 } // catch
             } // if connected
         } // ReadMLFB_Click
@@ -756,8 +753,7 @@ namespace QuasaZa
         {
             try
             {
-                String sClock = BulkClk.Text;
-                Int32 iClock = System.Convert.ToInt32(sClock, 10);
+                Int32 iClock = System.Convert.ToInt32(BulkClk.Text, 10);
                 // The interval is clamped to 10..10000 ms: 5 becomes 10 and 20000 becomes 10000.
                 if (iClock < 10)
                 {
@@ -772,8 +768,7 @@ namespace QuasaZa
             }
             catch
             {
-                string sError = "Error";
-                MessageBox.Show(sError);
+                MessageBox.Show("Error");
             }
         } // StartBulk_Click
 
@@ -908,8 +903,7 @@ namespace QuasaZa
                     // The timer is stopped before MessageBox.Show, because the dialog pumps
                     // messages and would otherwise keep raising ticks behind it.
                     timer1.Enabled = false;
-                    string sError = "Error";
-                    MessageBox.Show(sError);
+                    MessageBox.Show("Error");
 
                }
            } // if
@@ -937,8 +931,7 @@ namespace QuasaZa
                 }
                 catch
                 {
-                    string sError = "Error";
-                    MessageBox.Show(sError);
+                    MessageBox.Show("Error");
                 }
 
             } // if connected
@@ -956,8 +949,7 @@ namespace QuasaZa
                 }
                 catch
                 {
-                    string sError = "Error";
-                    MessageBox.Show(sError);
+                    MessageBox.Show("Error");
                 }
 
             } // if connected
@@ -984,8 +976,7 @@ namespace QuasaZa
                     // stays in the connected state after a failed disconnect.
                     connected = false;
                     checkConnect.Checked = false;
-                    string sError = "Error";
-                    MessageBox.Show(sError);
+                    MessageBox.Show("Error");
                 }
             } // if connected
         }
@@ -1008,8 +999,7 @@ namespace QuasaZa
                     // The polling timer is stopped here as well, so it does not keep failing
                     // behind the message box.
                     timer1.Enabled = false;
-                    string sError = "Error";
-                    MessageBox.Show(sError);
+                    MessageBox.Show("Error");
 
                 }
             } // if connected
@@ -1036,8 +1026,7 @@ namespace QuasaZa
                 }
                 catch
                 {
-                    string sError = "Error";
-                    MessageBox.Show(sError);
+                    MessageBox.Show("Error");
                 }
 
             } // if connected
@@ -1061,8 +1050,7 @@ namespace QuasaZa
                 }
                 catch
                 {
-                    string sError = "Error";
-                    MessageBox.Show(sError);
+                    MessageBox.Show("Error");
                 }
 
             } // if connected
@@ -1079,8 +1067,7 @@ namespace QuasaZa
                 }
                 catch
                 {
-                    string sError = "Error";
-                    MessageBox.Show(sError);
+                    MessageBox.Show("Error");
                 }
 
             } // if connected
@@ -1096,8 +1083,7 @@ namespace QuasaZa
                 }
                 catch
                 {
-                    string sError = "Error";
-                    MessageBox.Show(sError);
+                    MessageBox.Show("Error");
                 }
             } // if connected
         }
@@ -1112,8 +1098,7 @@ namespace QuasaZa
                 }
                 catch
                 {
-                    string sError = "Error";
-                    MessageBox.Show(sError);
+                    MessageBox.Show("Error");
                 }
 
             } // if connected
@@ -1129,8 +1114,7 @@ namespace QuasaZa
                 }
                 catch
                 {
-                    string sError = "Error";
-                    MessageBox.Show(sError);
+                    MessageBox.Show("Error");
                 }
 
             } // if connected
@@ -1170,8 +1154,7 @@ namespace QuasaZa
                 }
                 catch
                 {
-                    string sError = "Error";
-                    MessageBox.Show(sError);
+                    MessageBox.Show("Error");
                 }
             } // if connected
 
@@ -1200,8 +1183,7 @@ namespace QuasaZa
                 }
                 catch
                 {
-                    string sError = "Error";
-                    MessageBox.Show(sError);
+                    MessageBox.Show("Error");
                 }
             }  // if connected
 

@@ -67,15 +67,12 @@ Public Class Form1
         If connected = True Then         ' Verbindung aufgebaut!
             Exit Sub
         End If
-        Dim hresult As String
         Dim DPAdr As Integer
         Dim rack As Integer
         Dim slot As Integer
-        Dim myString As String
 
         Try
-            myString = MPIAdr.Text
-            DPAdr = Convert.ToInt32(myString, 10)
+            DPAdr = Convert.ToInt32(MPIAdr.Text, 10)
             rack = Convert.ToInt32(tbRack.Text)
             slot = Convert.ToInt32(tbSlot.Text)
             SPS_3.Connect_DP(PLCNames.Text, DPAdr, rack, slot)
@@ -86,8 +83,7 @@ Public Class Form1
         Catch
             connected = False
             CheckConnect.Checked = False
-            hresult = "Error"
-            MessageBox.Show(hresult)
+            MessageBox.Show("Error")
             Exit Sub
         End Try
     End Sub
@@ -97,8 +93,6 @@ Public Class Form1
     '                           Verbindung zur SPS Trennen
     '----------------------------------------------------------------------------------------------
     Private Sub Disconnect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Disconnect.Click
-        Dim hresult As String
-
         If connected = False Then ' keine Verbindung aufgebaut
             Exit Sub
         End If
@@ -116,8 +110,7 @@ Public Class Form1
             ' closed and Connect may be used again.
             connected = False
             CheckConnect.Checked = False
-            hresult = "Error"
-            MessageBox.Show(hresult)
+            MessageBox.Show("Error")
             Exit Sub
         End Try
     End Sub
@@ -127,8 +120,6 @@ Public Class Form1
     '                           Info über eingebundene CPU lesen
     '----------------------------------------------------------------------------------------------
     Private Sub ReadMLFB_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReadMLFB.Click
-        Dim hresult As String
-
         If connected = False Then
             Exit Sub
         End If
@@ -145,8 +136,7 @@ Public Class Form1
                 StateBox.Text = "Stop"
             End If
         Catch
-            hresult = "Error"
-            MessageBox.Show(hresult)
+            MessageBox.Show("Error")
         End Try
     End Sub
 
@@ -155,7 +145,6 @@ Public Class Form1
     '                           Single value M5.4 lesen
     '----------------------------------------------------------------------------------------------
     Private Sub ReadM54_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReadM54.Click
-        Dim hresult As String
         Dim value As Integer
 
         If connected = False Then
@@ -171,8 +160,7 @@ Public Class Form1
                 M54Box.Checked = False
             End If
         Catch
-            hresult = "Error"
-            MessageBox.Show(hresult)
+            MessageBox.Show("Error")
         End Try
     End Sub
 
@@ -181,8 +169,6 @@ Public Class Form1
     '                           Single value M5.4 schreiben
     '----------------------------------------------------------------------------------------------
     Private Sub WriteM54_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles WriteM54.Click
-        Dim hresult As String
-
         If connected = False Then
             Exit Sub
         End If
@@ -194,8 +180,7 @@ Public Class Form1
                 SPS.M(5, 4) = 0
             End If
         Catch
-            hresult = "Error"
-            MessageBox.Show(hresult)
+            MessageBox.Show("Error")
         End Try
     End Sub
 
@@ -204,7 +189,6 @@ Public Class Form1
     '                           Single value MW20 lesen
     '----------------------------------------------------------------------------------------------
     Private Sub ReadMW20_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReadMW20.Click
-        Dim hresult As String
         Dim value As Integer
 
         If connected = False Then
@@ -215,8 +199,7 @@ Public Class Form1
             value = SPS.MW(20)
             MW_20Box.Text = value.ToString()
         Catch
-            hresult = "Error"
-            MessageBox.Show(hresult)
+            MessageBox.Show("Error")
         End Try
     End Sub
 
@@ -225,8 +208,6 @@ Public Class Form1
     '                           Single value MW20 schreiben
     '----------------------------------------------------------------------------------------------
     Private Sub WriteMW20_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles WriteMW20.Click
-        Dim hresult As String
-
         If connected = False Then
             Exit Sub
         End If
@@ -236,8 +217,7 @@ Public Class Form1
             ' shows the error box and writes nothing.
             SPS.MW(20) = Convert.ToInt16(MW_20Box.Text)
         Catch
-            hresult = "Error"
-            MessageBox.Show(hresult)
+            MessageBox.Show("Error")
         End Try
     End Sub
 
@@ -247,7 +227,6 @@ Public Class Form1
     '----------------------------------------------------------------------------------------------
     Private Sub MD10_Read_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MD10_Read.Click
         Dim value As Integer
-        Dim hresult As String
 
         If connected = False Then
             Exit Sub
@@ -257,8 +236,7 @@ Public Class Form1
             value = SPS.MD(10)
             MD10_Box.Text = value.ToString()
         Catch
-            hresult = "Error"
-            MessageBox.Show(hresult)
+            MessageBox.Show("Error")
         End Try
     End Sub
 
@@ -267,8 +245,6 @@ Public Class Form1
     '                           Single value MD10 schreiben
     '----------------------------------------------------------------------------------------------
     Private Sub MD10_Write_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MD10_Write.Click
-        Dim hresult As String
-
         If connected = False Then
             Exit Sub
         End If
@@ -276,8 +252,7 @@ Public Class Form1
         Try
             SPS.MD(10) = Convert.ToInt32(MD10_Box.Text)
         Catch
-            hresult = "Error"
-            MessageBox.Show(hresult)
+            MessageBox.Show("Error")
         End Try
     End Sub
 
@@ -286,8 +261,6 @@ Public Class Form1
     '                           Single value DB20.DBW4 lesen
     '----------------------------------------------------------------------------------------------
     Private Sub ReadDB20_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReadDB20.Click
-        Dim hresult As String
-
         If connected = False Then
             Exit Sub
         End If
@@ -295,8 +268,7 @@ Public Class Form1
         Try
             DB20_Box.Text = SPS.DW(20, 4).ToString()
         Catch
-            hresult = "Error"
-            MessageBox.Show(hresult)
+            MessageBox.Show("Error")
         End Try
     End Sub
 
@@ -305,8 +277,6 @@ Public Class Form1
     '                           Single value DB20.DBW4 schreiben
     '----------------------------------------------------------------------------------------------
     Private Sub WriteDB20_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles WriteDB20.Click
-        Dim hresult As String
-
         If connected = False Then
             Exit Sub
         End If
@@ -314,8 +284,7 @@ Public Class Form1
         Try
             SPS.DW(20, 4) = Convert.ToInt32(DB20_Box.Text)
         Catch
-            hresult = "Error"
-            MessageBox.Show(hresult)
+            MessageBox.Show("Error")
         End Try
     End Sub
 
@@ -324,13 +293,10 @@ Public Class Form1
     '                           Zyklisches Lesen starten
     '----------------------------------------------------------------------------------------------
     Private Sub StartBulk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles StartBulk.Click
-        Dim hresult As String
-        Dim myString As String
         Dim intervall As Integer
 
         Try
-            myString = BulkClk.Text
-            intervall = Convert.ToInt32(myString, 10)
+            intervall = Convert.ToInt32(BulkClk.Text, 10)
             ' Clamped to 10..10000 ms: 5 becomes 10, 20000 becomes 10000. The timer starts even
             ' without a connection; ticks then only clear the list.
             If intervall < 10 Then
@@ -342,8 +308,7 @@ Public Class Form1
             timer1.Interval = intervall
             timer1.Enabled = True
         Catch
-            hresult = "Error"
-            MessageBox.Show(hresult)
+            MessageBox.Show("Error")
         End Try
     End Sub
 
@@ -360,8 +325,6 @@ Public Class Form1
     '                           MB4 bis MB19 auf 0 setzen
     '----------------------------------------------------------------------------------------------
     Private Sub Write_Bulk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Write_Bulk.Click
-        Dim hresult As String
-
         If connected = False Then
             Exit Sub
         End If
@@ -374,8 +337,7 @@ Public Class Form1
             SPS_3.DotNetWriteVals(77, 4, 0, leng, bytarr)  ' write 16 bytes at MB4 - MB19
         Catch
             timer1.Enabled = False
-            hresult = "Error"
-            MessageBox.Show(hresult)
+            MessageBox.Show("Error")
         End Try
     End Sub
 
@@ -391,7 +353,6 @@ Public Class Form1
         inTimer = True ' no reentrance possible
         ValueBox.Items.Clear()  ' Clearing of read box
         If connected = True Then
-            Dim hresult As String
             Try
                 Dim i, count, len As Integer
                 Dim retbytearr(), bytarr(4) As Byte
@@ -462,8 +423,7 @@ Public Class Form1
                 ' Disabling before the message box ends cyclic reading after any error; Start must
                 ' be pressed again.
                 timer1.Enabled = False
-                hresult = "Error"
-                MessageBox.Show(hresult)
+                MessageBox.Show("Error")
             End Try
             ' Lets the list repaint while inTimer is still True, so any tick dispatched here
             ' returns without reading.
@@ -482,7 +442,6 @@ Public Class Form1
         Dim bytarr(4) As Byte
         Dim retbytearr As Object
         Dim retfloat As Single
-        Dim hresult As String
         If connected = True Then
             Try
                 ' Same read as the cyclic one, limited to the first 4 bytes.
@@ -492,8 +451,7 @@ Public Class Form1
                 retfloat = System.BitConverter.ToSingle(bytarr, 0)
                 DB10_Box.Text = retfloat.ToString()
             Catch
-                hresult = "Error"
-                MessageBox.Show(hresult)
+                MessageBox.Show("Error")
             End Try
         End If
     End Sub
@@ -505,7 +463,6 @@ Public Class Form1
     Private Sub WriteDB10_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles WriteDB10.Click
         Dim bytarr(4) As Byte
         Dim myval As String
-        Dim hresult As String
         If connected = True Then
             Try
                 myval = DB10_Box.Text
@@ -518,8 +475,7 @@ Public Class Form1
                 Array.Reverse(bytarr)
                 SPS_3.DotNetWriteVals(68, 0, 10, 4, bytarr)  ' write DB10.DBB0 - DB10.DBB3
             Catch
-                hresult = "Error"
-                MessageBox.Show(hresult)
+                MessageBox.Show("Error")
             End Try
         End If
     End Sub

@@ -807,7 +807,7 @@ namespace QuasaZa
 
                     uint uiValue;
                     int iValue;
-                    byte[] bTemp = new byte[4];
+                    byte[] bTemp;
                     float fValue;
                     ushort usValue;
                     object pObject = new object();
@@ -1133,7 +1133,7 @@ namespace QuasaZa
                 try
                 {
                 float fValue;
-                byte[] bTemp = new byte[4];
+                byte[] bTemp;
 
                 // The placeholder is replaced by the driver; only the first four returned bytes
                 // are used by ToSingle.
@@ -1166,13 +1166,10 @@ namespace QuasaZa
             {
                 try
                 {
-                    byte[] bTemp = new byte[4];
-                    String sValue = DB10_Box.Text;
-
                     // Convert.ToSingle uses the current culture's decimal separator. GetBytes
                     // returns host order (1.0 gives 00 00 80 3F), so the reversal below sends 3F
                     // 80 00 00, matching the order ReadDB10_Click expects.
-                    bTemp = BitConverter.GetBytes(Convert.ToSingle(sValue));
+                    byte[] bTemp = BitConverter.GetBytes(Convert.ToSingle(DB10_Box.Text));
 
 
                     Array.Reverse(bTemp);

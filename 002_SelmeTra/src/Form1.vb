@@ -355,7 +355,7 @@ Public Class Form1
         If connected = True Then
             Try
                 Dim i, count, len As Integer
-                Dim retbytearr(), bytarr(4) As Byte
+                Dim retbytearr(), bytarr() As Byte
                 Dim retobj As Object
                 ' REAL and DWORD both take 4 bytes and share one branch; they differ only in the
                 ' decimal display below. Hex shows the raw 32 bits for both.
@@ -437,16 +437,15 @@ Public Class Form1
     '                           Single value float(DB10.DBD0) read
     '----------------------------------------------------------------------------------------------
     Private Sub ReadDB10_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReadDB10.Click
-        ' This five-element array is replaced by the returned array below; Array.Reverse then
-        ' reverses that returned array in place.
-        Dim bytarr(4) As Byte
-        Dim retbytearr As Object
+        ' Array.Reverse reverses the returned array in place.
+        Dim bytarr() As Byte
+        Dim retobj As Object
         Dim retfloat As Single
         If connected = True Then
             Try
                 ' Same read as the cyclic one, limited to the first 4 bytes.
-                SPS_3.DotNetReadVals(68, 0, 10, 4, retbytearr)  ' read 4 bytes from DB10.DBB0 - DB10.DBB3
-                bytarr = retbytearr
+                SPS_3.DotNetReadVals(68, 0, 10, 4, retobj)  ' read 4 bytes from DB10.DBB0 - DB10.DBB3
+                bytarr = retobj
                 Array.Reverse(bytarr)
                 retfloat = System.BitConverter.ToSingle(bytarr, 0)
                 DB10_Box.Text = retfloat.ToString()
@@ -461,15 +460,13 @@ Public Class Form1
     '                           Single value float(DB10.DBD0) write
     '----------------------------------------------------------------------------------------------
     Private Sub WriteDB10_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles WriteDB10.Click
-        Dim bytarr(4) As Byte
-        Dim myval As String
+        Dim bytarr() As Byte
         If connected = True Then
             Try
-                myval = DB10_Box.Text
                 ' Convert.ToSingle parses with the current culture, as ToString in ReadDB10
                 ' formats with it, so the decimal separator typed must match the one Read
                 ' displays.
-                bytarr = System.BitConverter.GetBytes(Convert.ToSingle(myval))  ' Convert float value to byte array
+                bytarr = System.BitConverter.GetBytes(Convert.ToSingle(DB10_Box.Text))  ' Convert float value to byte array
                 ' Reversed into the order ReadDB10 expects. For 10, GetBytes gives 00 00 20 41,
                 ' which is written as 41 20 00 00.
                 Array.Reverse(bytarr)

@@ -41,14 +41,14 @@ Public Class Form1
         SPS_2 = SPS
         SPS_3 = SPS
 
-        Dim b As String = ""
+        Dim stationName As String = ""
 
         ' Stations are fetched once at startup, so stations configured later need a restart. Names
         ' come back through the ByRef argument until the returned name is empty.
-        SPS.FirstStation(b)
-        While b <> ""
-            PLCNames.Items.Add(b)
-            SPS.NextStation(b)
+        SPS.FirstStation(stationName)
+        While stationName <> ""
+            PLCNames.Items.Add(stationName)
+            SPS.NextStation(stationName)
         End While
 
         ' With no stations nothing is selected and PLCNames keeps its designer text, which Connect

@@ -1094,7 +1094,7 @@ namespace QuasaZa
             {
                 try
                 {
-                    DB20_Box.Text = (SPS.get_DW(20, 4)).ToString();
+                    DB20_Box.Text = SPS.get_DW(20, 4).ToString();
                 }
                 catch
                 {
